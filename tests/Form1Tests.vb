@@ -145,7 +145,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub RestoreWithIisControlBringsTheRowsBack()
+    Public Sub RestoreWithIisControlBringsTheRowsBackEvenIntoADroppedDatabase()
         CreateDatabaseWithRows()
         Execute(Database, DumpFile)
         Psql(Database, "DELETE FROM item")
@@ -154,15 +154,9 @@ Public Class Form1Tests
         Execute(Database, DumpFile)
         Assert.Equal("復元処理終了", Form.lblMessage.Text)
         Assert.Equal("3", Psql(Database, "SELECT count(*) FROM item"))
-    End Sub
 
-    <Fact>
-    Public Sub RestoreIntoAMissingDatabaseGoesOnPastTheFailedDrop()
-        CreateDatabaseWithRows()
-        Execute(Database, DumpFile)
+        ' dropdb fails on a missing database; the restore goes on.
         Psql("postgres", "DROP DATABASE " & Database)
-        Form.optSel2.PerformClick()
-        Form.CheckBox3.Checked = False
         Execute(Database, DumpFile)
         Assert.Equal("復元処理終了", Form.lblMessage.Text)
         Assert.Equal("3", Psql(Database, "SELECT count(*) FROM item"))
