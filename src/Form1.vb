@@ -95,7 +95,8 @@ Public Class Form1
         Try
             lblMessage.Text = "退避処理開始"
             'バックアップコマンド実行
-            If RunAs(Application.StartupPath & "\Backup.bat", txtDb.Text & "\bin" & " kokuho " & txtDbNm.Text & " " & txtFile.Text) > 0 Then
+            If RunAs(Application.StartupPath & "\Backup.bat", QuoteArg(txtDb.Text & "\bin") & " kokuho " & QuoteArg(txtDbNm.Text) & " " & QuoteArg(txtFile.Text)) > 0 Then
+                lblMessage1.Text = "退避処理に失敗しました。"
                 Return bSts
             End If
             lblMessage.Text = "退避処理終了"
@@ -123,7 +124,7 @@ Public Class Form1
                 End If
             End If
             Sleep(500)
-            If RunAs(Application.StartupPath & "\Restore.bat", txtDb.Text & "\bin" & " kokuho " & txtDbNm.Text & " " & txtFile.Text) > 0 Then
+            If RunAs(Application.StartupPath & "\Restore.bat", QuoteArg(txtDb.Text & "\bin") & " kokuho " & QuoteArg(txtDbNm.Text) & " " & QuoteArg(txtFile.Text)) > 0 Then
                 lblMessage1.Text = "復元処理に失敗しました。"
                 Return bSts
             End If

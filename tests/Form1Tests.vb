@@ -60,11 +60,11 @@ Public Class Form1Tests
         dialog.Controls.OfType(Of Button)().Single(Function(b) b.Text = text).PerformClick()
     End Sub
 
-    ' Fills the fields, unticks batch mode, clicks 実行 and answers the confirmation.
-    Private Sub Execute(dbName As String, fileName As String, Optional answer As String = "Yes")
+    ' Fills the fields, sets batch mode (off unless asked), clicks 実行 and answers the confirmation.
+    Private Sub Execute(dbName As String, fileName As String, Optional answer As String = "Yes", Optional batch As Boolean = False)
         Form.txtDbNm.Text = dbName
         Form.txtFile.Text = fileName
-        Form.CheckBox4.Checked = False
+        Form.CheckBox4.Checked = batch
         OnDialog(Sub(d) ClickButton(d, answer))
         Form.cmdExe.PerformClick()
     End Sub
@@ -141,6 +141,9 @@ Public Class Form1Tests
     <Fact>
     Public Sub BackupOfAMissingDatabaseShowsTheFailure()
         Execute("dbuty_missing", DumpFile)
+        Assert.Equal("退避処理に失敗しました。", Form.lblMessage1.Text)
+
+        Execute("dbuty_missing", DumpFile, batch:=True)
         Assert.Equal("退避処理に失敗しました。", Form.lblMessage1.Text)
     End Sub
 
