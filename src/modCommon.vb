@@ -6,7 +6,7 @@ Imports System.IO
 ''' </summary>
 Module modCommon
     ' --- Windows win32 api constants ---
-    Public Const PROCESS_QUERY_INFOMATION As Long = 1024&
+    Public Const PROCESS_QUERY_INFORMATION As Long = 1024&
     Public Const STILL_ACTIVE As Long = &H103
     Public Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
     Public Declare Function OpenProcess Lib "kernel32" Alias "OpenProcess" (ByVal dwDesiredAccess As Long, ByVal bInheritHandle As Long, ByVal dwProcessId As Long) As Long
